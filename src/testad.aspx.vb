@@ -249,17 +249,6 @@ Public Class admin_securitygroups_testad
 
         Dim ADDomainsTable As DataTable = New DataTable()
 
-        Dim DisplayName As String = ""
-        Dim GivenName As String = ""
-        Dim Surname As String = ""
-        Dim EmailAddress As String = ""
-        Dim SamAccountName As String = ""
-
-        Dim Department As String = ""
-        Dim Office As String = ""
-        Dim strUserID As String = ""
-        Dim Enabled As Boolean
-
         ADDomainsTable = Passwordstate.ActiveDirectory.QueryAllDomainsSortedByFQDNLength()
 
         DebugCounter = DebugCounter + 1
@@ -276,10 +265,25 @@ Public Class admin_securitygroups_testad
 
         If GrpPrinc IsNot Nothing Then
 
+            ' Recorded as its walk starts, so each group is walked once, and a nested group that
+            ' loops back to one already recorded is not walked again.
+            SecurityGroupProcessed.Rows.Add(ObjectSID)
+
             DebugCounter = DebugCounter + 1
             DebugLabel.Text = DebugLabel.Text + "Debug " & DebugCounter.ToString() & ": For Each p As Principal In GroupPrincipal.GetMembers()<br><br>"
 
             For Each p As Principal In GrpPrinc.GetMembers()
+
+                Dim DisplayName As String = ""
+                Dim GivenName As String = ""
+                Dim Surname As String = ""
+                Dim EmailAddress As String = ""
+                Dim SamAccountName As String = ""
+
+                Dim Department As String = ""
+                Dim Office As String = ""
+                Dim strUserID As String = ""
+                Dim Enabled As Boolean
 
                 DebugCounter = DebugCounter + 1
                 DebugLabel.Text = DebugLabel.Text + "Debug " & DebugCounter.ToString() & ": If p.StructuralObjectClass <> 'group' Then<br><br>"
@@ -299,10 +303,8 @@ Public Class admin_securitygroups_testad
 
                     If Not foundUser Is Nothing Then
 
-                        ' Ignore names one attribute to skip, e.g. ?Ignore=Surname. These
-                        ' variables are declared outside the loop, so a skipped field keeps the
-                        ' previous member's value rather than going blank, and so do Department
-                        ' and Office when a user lacks them.
+                        ' Ignore names one attribute to skip, e.g. ?Ignore=Surname; the skipped field
+                        ' stays blank, as do Department and Office when a user lacks them.
                         If Not Request.QueryString("Ignore") = "DisplayName" Then DisplayName = foundUser.DisplayName
                         If Not Request.QueryString("Ignore") = "GivenName" Then GivenName = foundUser.GivenName
                         If Not Request.QueryString("Ignore") = "Surname" Then Surname = foundUser.Surname
@@ -353,21 +355,13 @@ Public Class admin_securitygroups_testad
                     DebugCounter = DebugCounter + 1
                     DebugLabel.Text = DebugLabel.Text + "Debug " & DebugCounter.ToString() & ": strDomainName = GetDomainFQDN(FQDN)<br><br>"
 
-                    ' This overwrites the parameter, so users listed after this group in the same
-                    ' loop build their fallback name from this group's domain.
-                    FQDN = Passwordstate.ActiveDirectory.GetDomainFQDN(p.DistinguishedName)
+                    Dim GroupFQDN As String = Passwordstate.ActiveDirectory.GetDomainFQDN(p.DistinguishedName)
 
                     DebugCounter = DebugCounter + 1
                     DebugLabel.Text = DebugLabel.Text + "Debug " & DebugCounter.ToString() & ": QuerySecurityGroupMembership(intSecurityGroupID, p.Name, FQDN, p.Sid.Value)<br><br>"
 
-                    ' Records the current group before deciding whether to descend, so a nested
-                    ' group that loops back to a group already on this path is not expanded again.
-                    ' A group with no nested groups is never recorded, so one reached through two
-                    ' parents is expanded twice.
-                    SecurityGroupProcessed.Rows.Add(ObjectSID)
-
                     If Not Passwordstate.Common.QueryValueExistsInDataTable(SecurityGroupProcessed, "ObjectSID", p.Sid.Value) Then
-                        QuerySecurityGroupMembership(p.Name, FQDN, p.Sid.Value)
+                        QuerySecurityGroupMembership(p.Name, GroupFQDN, p.Sid.Value)
                     End If
 
                 End If

@@ -22,36 +22,6 @@ Public Class admin_securitygroups_testad_aspx
 
     Private Shared __fileDependencies As Object
 
-    ''' <summary>
-    ''' Each WithEvents field is assigned inside its builder, so Handles clauses in the code-behind
-    ''' attach as the control is created.
-    ''' </summary>
-    Protected WithEvents Head1 As HtmlHead
-
-    Protected WithEvents litHead As Literal
-
-    Protected WithEvents Image2 As Image
-
-    Protected WithEvents SecurityGroupLabel As Label
-
-    Protected WithEvents SecurityGroupName As TextBox
-
-    Protected WithEvents SearchButton As ImageButton
-
-    Protected WithEvents ADDomainLDAP As TextBox
-
-    Protected WithEvents loadingImage1 As Image
-
-    Protected WithEvents DebugLabel As Label
-
-    Protected WithEvents StatusLabel As Label
-
-    Protected WithEvents ClearButton As LinkButton
-
-    Protected WithEvents ReturnButton As LinkButton
-
-    Protected WithEvents form1 As HtmlForm
-
     <DebuggerNonUserCode()>
     Public Sub New()
         MyBase.New()
