@@ -3,11 +3,11 @@
 Namespace System.DirectoryServices.AccountManagement
 
     Public Enum ContextType
-        Domain = 1
+        Domain
     End Enum
 
     Public Enum IdentityType
-        DistinguishedName = 3
+        DistinguishedName
     End Enum
 
     ''' <summary>A domain, reached by its name with the given account.</summary>

@@ -4,11 +4,11 @@
 Namespace System.DirectoryServices
 
     Public Enum AuthenticationTypes
-        Secure = 1
+        Secure
     End Enum
 
     Public Enum SearchScope
-        Subtree = 2
+        Subtree = LdapConnection.SCOPE_SUB
     End Enum
 
     ''' <summary>The values of one attribute.</summary>
