@@ -312,7 +312,7 @@ Namespace Telerik.Web.UI
 
         Public ReadOnly Property SelectedItems As List(Of RadListBoxItem)
             Get
-                Return Items.FindAll(Function(item) Items.IndexOf(item) = Selected)
+                Return If(Selected < 0, New List(Of RadListBoxItem)(), Items.GetRange(Selected, 1))
             End Get
         End Property
 
@@ -340,9 +340,9 @@ Namespace Telerik.Web.UI
         End Sub
 
         Protected Overrides Sub RenderContents(writer As HtmlTextWriter)
+            Dim clientHandler As String = If(String.IsNullOrEmpty(OnClientSelectedIndexChanged), "", OnClientSelectedIndexChanged & "();")
             For index As Integer = 0 To Items.Count - 1
-                Dim onClick As String = If(String.IsNullOrEmpty(OnClientSelectedIndexChanged), "", OnClientSelectedIndexChanged & "();")
-                If AutoPostBack Then onClick &= Page.ClientScript.GetPostBackEventReference(Me, index.ToString())
+                Dim onClick As String = clientHandler & If(AutoPostBack, Page.ClientScript.GetPostBackEventReference(Me, index.ToString()), "")
                 writer.Write("<div class=""rlbItem{0}"" onclick=""{1}""><img src=""{2}"" alt="""" /> {3}</div>", If(index = Selected, " rlbSelected", ""), HttpUtility.HtmlAttributeEncode(onClick), ResolveClientUrl(Items(index).ImageUrl), HttpUtility.HtmlEncode(Items(index).Text))
             Next
         End Sub
