@@ -70,14 +70,15 @@ Public Class admin_securitygroups_testad
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
+        If Passwordstate.SecurityAdmin.QueryIfSecurityAdminRole("PS Security Groups") = False Then
+            ' Checked on postbacks too. True ends the request here, so nothing below runs for users
+            ' without the role.
+            Response.Redirect("/error/nonsecurityadmin.aspx", True)
+        End If
+
         If Not Page.IsPostBack Then
 
             litHead.Text = Environment.NewLine + Passwordstate.Common.ReturnCSSStyling()
-
-            If Passwordstate.SecurityAdmin.QueryIfSecurityAdminRole("PS Security Groups") = False Then
-                ' True ends the request here, so nothing below runs for users without the role.
-                Response.Redirect("/error/nonsecurityadmin.aspx", True)
-            End If
 
             ' The page object and this table are new on every request, so the column is added on
             ' postbacks too; without it Rows.Add in the membership walk throws.
@@ -185,21 +186,23 @@ Public Class admin_securitygroups_testad
                         ' (&(objectClass=group)(cn=*sales*)).
                         Searcher.Filter = "(&(objectClass=group)(cn=*" + Name + "*))"
 
-                        For Each result As SearchResult In Searcher.FindAll()
-                            FoundOne = True
+                        Using results As SearchResultCollection = Searcher.FindAll()
+                            For Each result As SearchResult In results
+                                FoundOne = True
 
-                            ' The binary objectSID becomes its S-1-... string form, which is the
-                            ' list value later passed to GroupPrincipal.FindByIdentity. A result
-                            ' without objectSID throws here and lands in the Catch.
-                            Dim securityId As SecurityIdentifier = New SecurityIdentifier(DirectCast(result.Properties("objectSID")(0), Byte()), 0)
-                            Dim objectSID As String = securityId.ToString()
+                                ' The binary objectSID becomes its S-1-... string form, which is the
+                                ' list value later passed to GroupPrincipal.FindByIdentity. A result
+                                ' without objectSID throws here and lands in the Catch.
+                                Dim securityId As SecurityIdentifier = New SecurityIdentifier(DirectCast(result.Properties("objectSID")(0), Byte()), 0)
+                                Dim objectSID As String = securityId.ToString()
 
-                            Dim Item As Telerik.Web.UI.RadListBoxItem = New Telerik.Web.UI.RadListBoxItem(result.GetDirectoryEntry().Properties("name").Value.ToString(), objectSID)
+                                Dim Item As Telerik.Web.UI.RadListBoxItem = New Telerik.Web.UI.RadListBoxItem(result.Properties("name")(0).ToString(), objectSID)
 
-                            Item.ImageUrl = "~/images/securitygroups_12x12.png"
-                            SecurityGroupListBox.Items.Add(Item)
+                                Item.ImageUrl = "~/images/securitygroups_12x12.png"
+                                SecurityGroupListBox.Items.Add(Item)
 
-                        Next
+                            Next
+                        End Using
 
                     End Using
                 End Using
@@ -342,6 +345,8 @@ Public Class admin_securitygroups_testad
                         DebugCounter = DebugCounter + 1
                         DebugLabel.Text = DebugLabel.Text + "<strong>Debug " & DebugCounter.ToString() & ": UserName=" + HttpUtility.HtmlEncode(strUserID) + ", GivenName=" + HttpUtility.HtmlEncode(GivenName) + ", Surname=" + HttpUtility.HtmlEncode(Surname) + ", EmailAddress=" + HttpUtility.HtmlEncode(EmailAddress) + ", DisplayName = " + HttpUtility.HtmlEncode(DisplayName) + ", SamAccountName = " + HttpUtility.HtmlEncode(SamAccountName) + ", Department = " + HttpUtility.HtmlEncode(Department) + ", Office = " + HttpUtility.HtmlEncode(Office) + ", Account Enabled = " + Enabled.ToString() + "</strong><br><br>"
 
+                        foundUser.Dispose()
+
                     Else
 
                         DebugCounter = DebugCounter + 1
@@ -368,11 +373,15 @@ Public Class admin_securitygroups_testad
 
             Next
 
+            GrpPrinc.Dispose()
+
         Else
 
             DebugCounter = DebugCounter + 1
             DebugLabel.Text = DebugLabel.Text + "Debug " & DebugCounter.ToString() & ": Else : If GroupPrincipal IsNot Nothing Then<br><br>"
         End If
+
+        ctx.Dispose()
 
         ADDomainsTable.Dispose()
 
@@ -385,33 +394,33 @@ Public Class admin_securitygroups_testad
 
         ' The provider is prepended here, so the configured connection string must not name one
         ' itself.
-        Dim dbConnection As OleDbConnection = New OleDbConnection("Provider=SQLNCLI11;" + ConfigurationManager.ConnectionStrings("PasswordstateConnectionString").ConnectionString)
-        dbConnection.Open()
+        Using dbConnection As OleDbConnection = New OleDbConnection("Provider=SQLNCLI11;" + ConfigurationManager.ConnectionStrings("PasswordstateConnectionString").ConnectionString)
+            dbConnection.Open()
 
-        Dim strSQL As String = ""
+            Dim strSQL As String = ""
 
-        ' OLE DB binds ? by position, so the name given to the parameter below plays no part in
-        ' matching.
-        strSQL = "SELECT * FROM [ADDomains] WHERE (FQDN = ?)"
+            ' OLE DB binds ? by position, so the name given to the parameter below plays no part in
+            ' matching.
+            strSQL = "SELECT * FROM [ADDomains] WHERE (FQDN = ?)"
 
-        Dim dbCommand As OleDbCommand = New OleDbCommand(strSQL, dbConnection)
-        ' Nothing is sent as "" so the parameter always carries a value.
-        dbCommand.Parameters.AddWithValue("@FQDN", If(FQDN, ""))
-        Dim objDR As OleDbDataReader = dbCommand.ExecuteReader()
+            Using dbCommand As OleDbCommand = New OleDbCommand(strSQL, dbConnection)
+                ' Nothing is sent as "" so the parameter always carries a value.
+                dbCommand.Parameters.AddWithValue("@FQDN", If(FQDN, ""))
+                Using objDR As OleDbDataReader = dbCommand.ExecuteReader()
 
-        If objDR.HasRows Then
-            ' If several rows share the FQDN the last one wins; with none the result is "".
-            While (objDR.Read())
+                    If objDR.HasRows Then
+                        ' If several rows share the FQDN the last one wins; with none the result is "".
+                        While (objDR.Read())
 
-                users_NetBIOSDomain = objDR("ADDomainNetBIOS").ToString()
+                            users_NetBIOSDomain = objDR("ADDomainNetBIOS").ToString()
 
-            End While
+                        End While
 
-        End If
+                    End If
 
-        objDR.Dispose()
-        dbCommand.Dispose()
-        dbConnection.Dispose()
+                End Using
+            End Using
+        End Using
 
         GetUsersNetBIOSDomain = users_NetBIOSDomain
     End Function

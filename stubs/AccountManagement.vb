@@ -10,8 +10,11 @@ Namespace System.DirectoryServices.AccountManagement
         DistinguishedName
     End Enum
 
-    ''' <summary>A domain, reached by its name with the given account.</summary>
+    ''' <summary>A domain, reached by its name with the given account. Its entries' connections are
+    ''' shared and kept open, so Dispose has nothing to close.</summary>
     Public Class PrincipalContext
+        Implements IDisposable
+
         Private ReadOnly name As String
         Private ReadOnly userName As String
         Private ReadOnly password As String
@@ -26,10 +29,15 @@ Namespace System.DirectoryServices.AccountManagement
         Friend Function GetEntry(distinguishedName As String) As DirectoryEntry
             Return New DirectoryEntry("LDAP://" & name & If(distinguishedName = "", "", "/" & distinguishedName), userName, password, AuthenticationTypes.Secure)
         End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
     End Class
 
     ''' <summary>A directory object, read from its entry.</summary>
     Public Class Principal
+        Implements IDisposable
+
         Friend ReadOnly Entry As DirectoryEntry
 
         Friend Sub New(context As PrincipalContext, entry As DirectoryEntry)
@@ -72,6 +80,10 @@ Namespace System.DirectoryServices.AccountManagement
         Public Function GetUnderlyingObject() As Object
             Return Entry
         End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Entry.Dispose()
+        End Sub
     End Class
 
     Public Class GroupPrincipal

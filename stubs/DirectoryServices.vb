@@ -121,10 +121,10 @@ Namespace System.DirectoryServices
         Public Property Filter As String
 
         ''' <summary>The entries found; continuation references are skipped.</summary>
-        Public Function FindAll() As List(Of SearchResult)
+        Public Function FindAll() As SearchResultCollection
             Dim constraints As New LdapSearchConstraints() With {.ServerTimeLimit = CInt(ServerTimeLimit.TotalSeconds)}
             Dim results As LdapSearchResults = searchRoot.Connect().Search(searchRoot.DistinguishedName, SearchScope, Filter, Nothing, False, constraints)
-            Dim found As New List(Of SearchResult)
+            Dim found As New SearchResultCollection()
             While results.hasMore()
                 Try
                     found.Add(New SearchResult(searchRoot, results.next()))
@@ -133,6 +133,15 @@ Namespace System.DirectoryServices
             End While
             Return found
         End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+        End Sub
+    End Class
+
+    ''' <summary>The results of one search, read in full, so Dispose has no handle to free.</summary>
+    Public Class SearchResultCollection
+        Inherits List(Of SearchResult)
+        Implements IDisposable
 
         Public Sub Dispose() Implements IDisposable.Dispose
         End Sub

@@ -26,6 +26,11 @@ Public Class PageTests
         Dim page As New Browser("corp\bob", "bob-pass")
         Assert.Equal(HttpStatusCode.Found, page.Response.StatusCode)
         Assert.Equal("/error/nonsecurityadmin.aspx", page.Response.Headers.Location.OriginalString)
+        ' Posting back the page's form runs its handlers too, so the check holds there as well.
+        page.Html = SignIn().Html
+        page.Search("finance")
+        Assert.Equal(HttpStatusCode.Found, page.Response.StatusCode)
+        Assert.Equal("/error/nonsecurityadmin.aspx", page.Response.Headers.Location.OriginalString)
     End Sub
 
     <Fact>
