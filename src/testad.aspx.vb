@@ -113,7 +113,6 @@ Public Class admin_securitygroups_testad
     Public Sub QueryADDomains()
         ' Purpose: You can pass blank parameters to this function to return all ADDomainNetBIOS.
 
-        Dim UserID As String = ""
         Dim intCount As Integer = 0
         Dim DT As DataTable = New DataTable()
         Dim DefaultDomain As String = ""
@@ -164,7 +163,6 @@ Public Class admin_securitygroups_testad
 
                 Dim FoundOne As Boolean = False
                 Dim FQDN As String = ADDomainComboBox.SelectedItem.Text
-                Dim ADDomainNetBIOS As String = ADDomainLDAP.Text
 
                 Using entry As DirectoryEntry = New DirectoryEntry("LDAP://" + FQDN, Session("PrivilegedAccountUserName").ToString(), Session("PrivilegedAccountPassword").ToString(), AuthenticationTypes.Secure)
                     Using Searcher As DirectorySearcher = New DirectorySearcher(entry)
