@@ -171,8 +171,6 @@ Public Class admin_securitygroups_testad
                         ' per-query limit are still returned.
                         Searcher.PageSize = 1000
                         Searcher.SearchScope = SearchScope.Subtree
-                        Dim SearchSeconds As System.TimeSpan = Searcher.ServerTimeLimit
-                        Searcher.ServerTimeLimit = SearchSeconds
 
                         Dim Name As String = LCase(SecurityGroupName.Text)
                         ' The backslash is escaped first; if it came later, it would re-escape the

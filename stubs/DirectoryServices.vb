@@ -117,13 +117,11 @@ Namespace System.DirectoryServices
 
         Public Property PageSize As Integer
         Public Property SearchScope As SearchScope = SearchScope.Subtree
-        Public Property ServerTimeLimit As TimeSpan
         Public Property Filter As String
 
         ''' <summary>The entries found; continuation references are skipped.</summary>
         Public Function FindAll() As SearchResultCollection
-            Dim constraints As New LdapSearchConstraints() With {.ServerTimeLimit = CInt(ServerTimeLimit.TotalSeconds)}
-            Dim results As LdapSearchResults = searchRoot.Connect().Search(searchRoot.DistinguishedName, SearchScope, Filter, Nothing, False, constraints)
+            Dim results As LdapSearchResults = searchRoot.Connect().Search(searchRoot.DistinguishedName, SearchScope, Filter, Nothing, False)
             Dim found As New SearchResultCollection()
             While results.hasMore()
                 Try
